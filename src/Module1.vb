@@ -9,7 +9,7 @@ Module Module1
                 sk.SetValue("DisableThumbsDBOnNetworkFolders", 0)
                 sk.Close()
             Else
-                Dim sk As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Policies\Microsoft\Windows\Explorer\", True)
+                Dim sk As RegistryKey = Registry.CurrentUser.CreateSubKey("Software\Policies\Microsoft\Windows\Explorer\")
                 sk.SetValue("DisableThumbsDBOnNetworkFolders", 1)
                 sk.Close()
             End If
